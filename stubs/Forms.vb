@@ -81,6 +81,11 @@ Namespace MicroFour.StrataFrame.UI.Windows.Forms
             End Try
         End Sub
 
+        ''' <summary>Mono leaves the focus, and the keys, on a picker that is disabled; it takes none.</summary>
+        Protected Overrides Sub OnKeyDown(ByVal e As KeyEventArgs)
+            If Enabled Then MyBase.OnKeyDown(e)
+        End Sub
+
         Protected Overrides Sub OnValueChanged(ByVal eventargs As EventArgs)
             MyBase.OnValueChanged(eventargs)
             If Not _Showing AndAlso _BusinessObject IsNot Nothing AndAlso _BusinessObject.CurrentRow IsNot Nothing Then
